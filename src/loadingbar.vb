@@ -1,0 +1,13 @@
+''' <summary>
+''' Progress window of a read-out. Mainform keeps one for its whole life, so closing it only hides it.
+''' </summary>
+Public Class loadingbar
+
+    Private Sub loadingbar_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        If e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            Me.Hide()
+        End If
+    End Sub
+
+End Class
