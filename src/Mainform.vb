@@ -122,6 +122,7 @@ Public Class Mainform
                     End If
                 Else
                     MsgBox("Error:No entries were identified")
+                    Exit Sub
                 End If
             End Using
             loading.Text = $"Currently processing to:1/{snpColumn.Count()}"
