@@ -26,8 +26,8 @@ Public Class Mainform
     Dim PubMed_Checkint As Integer = 0
     '用于检验密钥情况
     Dim ApiKey_Checkint As Integer = 0
-    Private Const PubmedApiUrl As String = "https://www.ncbi.nlm.nih.gov/entrez/eutils/einfo.fcgi"
-    Private Const ApiUrl As String = "https://eutils.ncbi.nlm.nih.gov/entrez/eutils/esearch.fcgi"
+    Private ReadOnly PubmedApiUrl As String = ConfigurationManager.AppSettings("PubmedApiUrl")
+    Private ReadOnly ApiUrl As String = ConfigurationManager.AppSettings("ApiUrl")
     Dim query As String
     Dim loading As New loadingbar
     Dim resultform As New resultform
@@ -163,7 +163,7 @@ Public Class Mainform
 
     End Function
     Private Async Function CheckPubMedConnection() As Task
-        Dim apiUrl As String = "https://pubmed.ncbi.nlm.nih.gov"
+        Dim apiUrl As String = ConfigurationManager.AppSettings("CheckPubMedConnection.apiUrl")
         Dim requestTimeout As Integer = 2000
 
         Dim request As HttpWebRequest = DirectCast(WebRequest.Create(apiUrl), HttpWebRequest)
