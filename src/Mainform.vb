@@ -170,6 +170,7 @@ Public Class Mainform
         request.Timeout = requestTimeout
         Try
             Dim response As HttpWebResponse = DirectCast(request.GetResponse(), HttpWebResponse)
+            response.Close()
 
             Select Case PubMed_Needkeycheck
                 Case False
