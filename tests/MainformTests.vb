@@ -84,7 +84,7 @@ Public Class MainformTests
     End Sub
 
     Private Function ResultText() As String
-        Dim results = Application.OpenForms.OfType(Of resultform)().FirstOrDefault()
+        Dim results = Application.OpenForms.OfType(Of resultform)().FirstOrDefault(Function(f) f.Visible)
         Return results?.TextBox1.Text
     End Function
 
@@ -180,10 +180,11 @@ Public Class MainformTests
                            Assert.Equal(expectedCounts, CountsAfterReadOut())
                            Assert.Contains("APIKEY审查通过", form.output_textbox.Text)
 
-                           ' Two more read-outs: each checks the connection again, and none asks for the key.
+                           ' Two more read-outs after closing the result window: each checks the connection
+                           ' again, none asks for the key, and the result window shows again.
                            Dim asked = False
                            For run = 1 To 2
-                               Application.OpenForms.OfType(Of resultform)().Single().TextBox1.Text = ""
+                               Application.OpenForms.OfType(Of resultform)().Single().Close()
                                Upload(export)
                                Using timer = WhenDialogOpens(Sub(dialog)
                                                                  asked = True
