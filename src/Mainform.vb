@@ -85,7 +85,7 @@ Public Class Mainform
 
                 While Not parser.EndOfData
                     Dim fields As String() = parser.ReadFields()
-                    If fields.Length >= 2 Then
+                    If fields.Length >= 7 Then
                         ' Header rows are dropped by their literal names, "snp" in the first
                         ' column and "trait" in the seventh. gotosearch reads traitColumn by
                         ' snpColumn's index, so both lists must stay the same length.

@@ -8,6 +8,7 @@ Public Class MainformTests
     Private ReadOnly form As New Mainform()
     Private ReadOnly export As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "export.txt")
     ' "periodontitis AND trait" in the stand-in's articles.txt, for Body mass index, Type 2 diabetes and Height.
+    ' The export's row with four fields holds no trait.
     Private ReadOnly expectedCounts As String = $"1{Environment.NewLine}2{Environment.NewLine}0"
 
     Shared Sub New()
