@@ -291,9 +291,9 @@ Public Class Mainform
                 Dim PubmedSearchurl As String
                 Select Case PubMed_Needkeycheck
                     Case False
-                        PubmedSearchurl = $"{ApiUrl}?db=pubmed&term={Me.query_TextBox.Text} AND {traitColumn(i)}"
+                        PubmedSearchurl = $"{ApiUrl}?db=pubmed&term={Uri.EscapeDataString($"{Me.query_TextBox.Text} AND {traitColumn(i)}")}"
                     Case True
-                        PubmedSearchurl = $"{ApiUrl}?db=pubmed&api_key={my_apikey}&term={Me.query_TextBox.Text} AND {traitColumn(i)}"
+                        PubmedSearchurl = $"{ApiUrl}?db=pubmed&api_key={my_apikey}&term={Uri.EscapeDataString($"{Me.query_TextBox.Text} AND {traitColumn(i)}")}"
                 End Select
 
                 ' 9,999,999 ms is about 2.8 hours for each request.

@@ -7,9 +7,9 @@ Public Class MainformTests
 
     Private ReadOnly form As New Mainform()
     Private ReadOnly export As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "export.txt")
-    ' "periodontitis AND trait" in the stand-in's articles.txt, for Body mass index, Type 2 diabetes and Height.
-    ' The export's row with four fields holds no trait.
-    Private ReadOnly expectedCounts As String = $"1{Environment.NewLine}2{Environment.NewLine}0"
+    ' "periodontitis AND trait" in the stand-in's articles.txt, for Body mass index, Type 2 diabetes, Height and
+    ' Crohn's disease & ulcerative colitis. The export's row with four fields holds no trait.
+    Private ReadOnly expectedCounts As String = $"1{Environment.NewLine}2{Environment.NewLine}0{Environment.NewLine}1"
 
     Shared Sub New()
         ' Keeps xunit's own context, which fails a test on an exception that an Async Sub handler throws.
@@ -170,7 +170,7 @@ Public Class MainformTests
                            PrepareReadOut("")
                            Assert.Equal(expectedCounts, CountsAfterReadOut())
                            Assert.Contains("Count value: 2", form.output_textbox.Text)
-                           Assert.Equal("Currently processing to:3/3", Application.OpenForms.OfType(Of loadingbar)().Single().Text)
+                           Assert.Equal("Currently processing to:4/4", Application.OpenForms.OfType(Of loadingbar)().Single().Text)
                        End Sub)
     End Sub
 
