@@ -106,7 +106,7 @@ Public Class Mainform
                     output_textbox.Text = $"{traitColumn.Count()} snps identified, begin to search from PubMed."
 
                     ' apikey_processing stores any non-empty key before it is checked, so later
-                    ' runs reuse it without asking again.
+                    ' runs reuse it without asking again. apiKey_False drops a rejected key.
                     If my_apikey = "" Then
 
                         Dim PubMed_apikey = InputBox("If you have the apikey of Pubmed, please fill in. If not, leave it blank", "message")
@@ -271,6 +271,7 @@ Public Class Mainform
     Public Async Sub apiKey_False()
         ' Invalid API key
         MsgBox("Error: Incorrect apikey")
+        my_apikey = ""
         Me.Invoke(Sub()
                       Readout_Button.Enabled = True
                   End Sub)

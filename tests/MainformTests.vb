@@ -199,11 +199,13 @@ Public Class MainformTests
     End Sub
 
     <Fact>
-    Public Sub ReadOut_WithARejectedKeyReportsItAndEnablesReadOutAgain()
+    Public Sub ReadOut_WithARejectedKeyReportsItAndAsksForAKeyAgain()
         WithPubMedStub(Sub()
                            PrepareReadOut("not-a-key")
                            Assert.Equal("Error: Incorrect apikey", MessageAfter(form.Readout_Button))
                            WaitFor(Function() form.Readout_Button.Enabled)
+                           Answer("demo-key-0001")
+                           Assert.Equal(expectedCounts, CountsAfterReadOut())
                        End Sub)
     End Sub
 
