@@ -193,7 +193,7 @@ Public Class Mainform
                               output_textbox.Text &= $"{vbCrLf}[{DateTime.Now.ToString("T")}]Error: Unable to connect to PubMed"
                           End Sub)
                 MsgBox($"Error: Unable to connect to PubMed")
-                Readout_Button.Enabled = True
+                Me.Invoke(Sub() Readout_Button.Enabled = True)
             Else
                 Me.Invoke(Sub()
                               output_textbox.Text &= $"{vbCrLf}[{DateTime.Now.ToString("T")}]Unable to connect to PubMed,try again:{PubMed_Checkint}/5"
@@ -239,16 +239,16 @@ Public Class Mainform
                     Me.Invoke(Sub() apiKey_True())
                     Return True
                 End If
-            Catch ex As TaskCanceledException
-                ' Only timeouts from client.Timeout are retried here. They use their own counter
-                ' with the same limit of six attempts.
+            Catch ex As Exception When TypeOf ex Is TaskCanceledException OrElse TypeOf ex Is HttpRequestException
+                ' Timeouts from client.Timeout and network errors are retried here. They use their own
+                ' counter with the same limit of six attempts.
                 ApiKey_Checkint += 1
                 If ApiKey_Checkint > 5 Then
                     Me.Invoke(Sub()
                                   output_textbox.Text &= $"{vbCrLf}{DateTime.Now.ToString("T")}Error: Unable to connect to PubMed"
                               End Sub)
                     MsgBox($"Error: Unable to connect to PubMed")
-                    Readout_Button.Enabled = True
+                    Me.Invoke(Sub() Readout_Button.Enabled = True)
                     Return False
                 Else
                     Me.Invoke(Sub()

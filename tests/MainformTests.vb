@@ -10,6 +10,8 @@ Public Class MainformTests
     ' "periodontitis AND trait" in the stand-in's articles.txt, for Body mass index, Type 2 diabetes, Height and
     ' Crohn's disease & ulcerative colitis. The export's row with four fields holds no trait.
     Private ReadOnly expectedCounts As String = $"1{Environment.NewLine}2{Environment.NewLine}0{Environment.NewLine}1"
+    ' Set when Read out is enabled from a thread other than the form's.
+    Private enabledOffTheUiThread As Boolean
 
     Shared Sub New()
         ' Keeps xunit's own context, which fails a test on an exception that an Async Sub handler throws.
@@ -18,6 +20,7 @@ Public Class MainformTests
 
     Public Sub New()
         form.Show()
+        AddHandler form.Readout_Button.EnabledChanged, Sub() enabledOffTheUiThread = enabledOffTheUiThread OrElse form.InvokeRequired
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -90,14 +93,14 @@ Public Class MainformTests
     End Function
 
     ' Runs the body with the PubMed stand-in started on the port that this test's config points the program at.
-    Private Shared Sub WithPubMedStub(body As Action)
+    Private Shared Sub WithPubMedStub(body As Action(Of Process))
         Dim port = New Uri(ConfigurationManager.AppSettings("ApiUrl")).Port
         Dim stub = Process.Start(New ProcessStartInfo("mono", $"""{Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PubMedStub.exe")}"" {port}") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         stub.StandardOutput.ReadLine()
         Try
-            body()
+            body(stub)
         Finally
-            stub.Kill()
+            If Not stub.HasExited Then stub.Kill()
             stub.WaitForExit()
         End Try
     End Sub
@@ -214,7 +217,26 @@ Public Class MainformTests
         PrepareReadOut("demo-key-0001")
         Assert.Equal("Error: Unable to connect to PubMed", MessageAfter(form.Readout_Button))
         WaitFor(Function() form.Readout_Button.Enabled)
+        Assert.False(enabledOffTheUiThread)
         Assert.Contains("try again:5/5", form.output_textbox.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ReadOut_WhenPubMedStopsDuringTheKeyCheckGivesUpAfterSixTries()
+        WithPubMedStub(Sub(stub)
+                           PrepareReadOut("demo-key-0001")
+                           ' The stand-in stops once the connection check has passed, before the key check asks it.
+                           AddHandler form.output_textbox.TextChanged, Sub()
+                                                                         If form.output_textbox.Text.Contains("Is preparing to check") AndAlso Not stub.HasExited Then
+                                                                             stub.Kill()
+                                                                             stub.WaitForExit()
+                                                                         End If
+                                                                     End Sub
+                           Assert.Equal("Error: Unable to connect to PubMed", MessageAfter(form.Readout_Button))
+                           WaitFor(Function() form.Readout_Button.Enabled)
+                           Assert.False(enabledOffTheUiThread)
+                           Assert.Contains("try again:5/5", form.output_textbox.Text)
+                       End Sub)
     End Sub
 
 End Class
