@@ -96,8 +96,6 @@ Public Class Mainform
                             traitColumn.Add(fields(6).Trim())
 
                         End If
-                    Else
-
                     End If
                 End While
 
@@ -192,7 +190,7 @@ Public Class Mainform
                 Me.Invoke(Sub()
                               output_textbox.Text &= $"{vbCrLf}[{DateTime.Now.ToString("T")}]Error: Unable to connect to PubMed"
                           End Sub)
-                MsgBox($"Error: Unable to connect to PubMed")
+                MsgBox("Error: Unable to connect to PubMed")
                 Me.Invoke(Sub() Readout_Button.Enabled = True)
             Else
                 Me.Invoke(Sub()
@@ -247,7 +245,7 @@ Public Class Mainform
                     Me.Invoke(Sub()
                                   output_textbox.Text &= $"{vbCrLf}{DateTime.Now.ToString("T")}Error: Unable to connect to PubMed"
                               End Sub)
-                    MsgBox($"Error: Unable to connect to PubMed")
+                    MsgBox("Error: Unable to connect to PubMed")
                     Me.Invoke(Sub() Readout_Button.Enabled = True)
                     Return False
                 Else
@@ -286,7 +284,7 @@ Public Class Mainform
 
 
         snpcountValue.Clear()
-        For i = 0 To snpColumn.Count - 1 Step +1
+        For i = 0 To snpColumn.Count - 1
 
             Using client As New HttpClient()
                 Dim PubmedSearchurl As String
